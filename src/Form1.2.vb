@@ -27,7 +27,6 @@ Partial Public Class Form1
     Private frmm() As Boolean
     Private fmclhm() As Boolean
     Private clclm() As Boolean
-    Dim CLM(), CLcl1(), CLcl2() As Double
     Private H, H2O, H3O As Object
     Private CL As Integer
     Dim y1(), y2(), b1(), b2(), b1cl(), b2cl(), y1cl(), y2cl() As Double

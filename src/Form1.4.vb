@@ -8,6 +8,8 @@ Partial Public Class Form1
         Dim b1, b1cl, b2, b2cl As Double
         Dim y1, y1cl, y2, y2cl As Double
         Dim mymaxfrih As String
+        Dim ppms As String
+        Dim maxfrmh As Double
         Dim hFound As Boolean
         Dim m, l, m1, m2 As Integer
         Dim x1, x2, y3, y4 As Integer

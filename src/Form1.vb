@@ -155,6 +155,14 @@ Partial Public Class Form1
         FileClose(1)
         FileClose(2)
     End Sub
+    Private Sub Load_sequences(sender As Object, e As EventArgs) Handles Button3.Click
+        Dim ofd As New OpenFileDialog()
+
+        ofd.InitialDirectory = CurDir()
+        ofd.Filter = "txt files (*.txt)|*.txt|All files (*.*)|*.*"
+        If ofd.ShowDialog() <> DialogResult.OK Then Exit Sub
+        TextBox9.Lines = IO.File.ReadAllLines(ofd.FileName)
+    End Sub
     Private Function Find_MSMS_L() As Boolean
         Find_MSMS_L = False
         MSMS_L_Found = False
