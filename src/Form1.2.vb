@@ -207,7 +207,7 @@ Partial Public Class Form1
             ' The divisor is the number of plain b and y ions over both peptides, scaled by the
             ' charge count. For example, i = 5, p = 4 and pc = 2 give 28; 14 matches give 50.
             s = s & "  " & Format(fmc / (2 * (i - 1) + 2 * (p - 1)) * 100 / pc(pn), "###") & "  "
-            If fmclclc > 0 Then s = s & Format(fmclhc / fmclc * 100, "###") & " "
+            If fmclc > 0 Then s = s & Format(fmclhc / fmclc * 100, "###") & " "
             s = s & Format(fic / tfri * 100, "###") & " "
             If CLcl1(CL) > 0 Then
                 For i1 = 1 To 4

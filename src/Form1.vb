@@ -163,6 +163,32 @@ Partial Public Class Form1
         If ofd.ShowDialog() <> DialogResult.OK Then Exit Sub
         TextBox9.Lines = IO.File.ReadAllLines(ofd.FileName)
     End Sub
+    ' Each line of the DX mass list holds the light mass, the heavy mass and the retention time in
+    ' s, tab-separated, in ascending light mass. Further columns stay in ldx.
+    Private Sub Load_DX_list(sender As Object, e As EventArgs) Handles Button4.Click
+        Dim ofd As New OpenFileDialog()
+
+        ofd.InitialDirectory = CurDir()
+        ofd.Filter = "txt files (*.txt)|*.txt|All files (*.*)|*.*"
+        If ofd.ShowDialog() <> DialogResult.OK Then Exit Sub
+        DX_filename = ofd.FileName
+        FileOpen(3, DX_filename, OpenMode.Input)
+        ndx = 0
+        Do While Not EOF(3)
+            line = LineInput(3)
+            ndx += 1
+            ReDim Preserve mdx(ndx)
+            ReDim Preserve mdxh(ndx)
+            ReDim Preserve rtdx(ndx)
+            ReDim Preserve ldx(ndx)
+            sl = Split(line, vbTab)
+            mdx(ndx) = Val(sl(0))
+            mdxh(ndx) = Val(sl(1))
+            rtdx(ndx) = Val(sl(2))
+            ldx(ndx) = line
+        Loop
+        FileClose(3)
+    End Sub
     Private Function Find_MSMS_L() As Boolean
         Find_MSMS_L = False
         MSMS_L_Found = False
