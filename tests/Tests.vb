@@ -91,6 +91,10 @@ Module Tests
         Return lines.FirstOrDefault(Function(l) l.Contains("(-)AGVKLDR(W)") And l.Contains("(K)FTNKGLR(-)"))
     End Function
 
+    Function Fields(line As String) As String()
+        Return Split(System.Text.RegularExpressions.Regex.Replace(line, " +", " ").Trim(), " ")
+    End Function
+
     Sub LoadAndUpdateProteins()
         Dim f = NewForm()
         Click(f, "Button3", Write("proteins.txt", proteins))
@@ -136,12 +140,18 @@ Module Tests
         Check(messages.Any(Function(m) m.Contains("satisfying conditions peptides")), "no peptide count shown")
         Dim pair As String = PairLine(lines)
         Check(pair IsNot Nothing, "pair not listed")
-        Dim v = Split(System.Text.RegularExpressions.Regex.Replace(pair, " +", " ").Trim(), " ")
+        Dim v = Fields(pair)
         ' number, mass, charge, scan, matches, mass, ppm, "ppm", peptide 1, protein, positions, peptide 2, ...
         Check(v(0) = "2" And v(2) = "+3" And v(3) = "101" And v(9) = "1" And v(10) = "1-7" And v(12) = "2" And v(13) = "5-11", "pair fields: " & pair)
         Check(Val(v(14)) > 0 And Val(v(15)) = 100 And Val(v(16)) > 0, "scores: " & pair)
         Check(lines.Any(Function(l) l.Contains("(R)WEKQYR(-)") And l.Contains("(-)O(-)")), "dead-end not listed")
         Check(lines.Contains(" 2 masses were matched"), "matched count")
+        ' Each protein twice: the windows of the two equal first partners overlap, and both passes
+        ' must still find all four pairs.
+        Click(f, "Button3", Write("twice.txt", proteins.Concat(proteins).ToArray()))
+        lines = Run(f)
+        Check(lines.Contains("2" & vbTab & "1730.99" & vbTab & "Number of matches by mass:  4"), "pairs counted by mass")
+        Check(lines.Where(Function(l) l.Contains("AGVKLDR(W)") And l.Contains("FTNKGLR(-)")).Count() = 4, "pairs listed")
     End Sub
 
     Sub WriteToFile()
