@@ -241,7 +241,7 @@ Partial Public Class Form1
             s = s & Format(r, "###") & vbTab & Format(q, "###") & vbTab & Format(q + p - 1, "###") & vbTab & Format(q + clp2 - 1, "###") & vbTab
             s = s & pr(r).prseq(q - 1) & vbTab & s2 & vbTab & pr(r).prseq(q + p) & vbTab
             If MSMS_L_Found Then
-                s = s & Format(fmc / (2 * (i - 1) + 2 * (p - 1)) * 100, "###") & vbTab
+                s = s & Format(fmc / (2 * (i - 1) + 2 * (p - 1)) * 100 / pc(pn), "###") & vbTab
                 s = s & Format(fmclhc / fmclc * 100, "###") & vbTab & Format(fic / tfri * 100, "###") & vbTab
                 If CLcl1(CL) > 0 Then
                     clclmsum = 0

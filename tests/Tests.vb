@@ -157,13 +157,14 @@ Module Tests
     Sub WriteToFile()
         Dim f = Loaded()
         Ctl(Of CheckBox)(f, "CheckBox4").Checked = True
-        Run(f)
+        Dim listed = Fields(PairLine(Run(f)))
         Dim rows = File.ReadAllLines(Path.Combine(dir, "dx_DXMSMS.txt")).Select(Function(l) Split(l, vbTab)).ToList()
         Dim pair = rows.First(Function(r) r(3) = "pair")
         ' the DX list line, matches, mass, ppm, then protein, start, end, CL site, peptide of each partner, scores
         Check(pair(0) = "1730.99115" And pair(7) = "1" And pair(8) = "1" And pair(9) = "7" And pair(10) = "4" And pair(12) = "AGVKLDR", "pair row")
         Check(pair(14) = "2" And pair(15) = "5" And pair(16) = "11" And pair(17) = "8" And pair(19) = "FTNKGLR", "partner")
         Check(Val(pair(21)) > 0 And pair(22) = "100" And Val(pair(23)) > 0, "scores")
+        Check(pair(21) = listed(14), "match percentage " & pair(21) & " in the file, " & listed(14) & " in the list")
         Check(rows.Any(Function(r) r(3) = "dead-end" And r(12) = "WEKQYR"), "dead-end row")
         Check(rows.Any(Function(r) r.Length = 4 And r(3) = "none"), "unmatched mass not written back")
         Check(messages.Last().Contains("dx_DXMSMS.txt"), "no message")
