@@ -63,97 +63,100 @@ Partial Public Class Form1
         FileOpen(1, MGF_filename, OpenMode.Input)
         MGF_precursors_filename = Mid(MGF_filename, 1, Len(MGF_filename) - 4) & "_precursors.txt"
         FileOpen(2, MGF_precursors_filename, OpenMode.Output)
-        np = 0
-        nl = 0
-        Do While Not EOF(1)
-            line = LineInput(1)
-            nl += 1
-            If line = "BEGIN IONS" Then
-                np += 1
-                s = ""
-                ReDim Preserve pm(np)
-                ReDim Preserve pi(np)
-                ReDim Preserve pc(np)
-                ReDim Preserve rt(np)
-                ReDim Preserve sc(np)
-                ReDim Preserve ps(np)
-                ReDim Preserve p1(np)
-                ReDim Preserve lp(np)
-                ReDim Preserve pl(np)
-                ' Stores the position just after the BEGIN IONS line. The spectrum readers seek
-                ' back here and skip the same five header lines read below, so the header layout
-                ' must stay fixed.
-                ps(np) = Seek(1)
-                LineInput(1)
-                nl += 1
+        Try
+            np = 0
+            nl = 0
+            Do While Not EOF(1)
                 line = LineInput(1)
                 nl += 1
-                sl = Split(line, " ")
-                pm(np) = Val(Mid(sl(0), 9))
-                pi(np) = Val(sl(1))
-                line = LineInput(1)
-                nl += 1
-                ' Only one character is read, so a charge of 10 or more keeps just its first
-                ' digit.
-                pc(np) = Val(Mid(line, 8, 1))
-                line = LineInput(1)
-                nl += 1
-                ' rt is Integer, so the seconds value is rounded on assignment.
-                rt(np) = Val(Mid(line, 13))
-                line = LineInput(1)
-                nl += 1
-                sc(np) = Val(Mid(line, 7))
-                ' Converts m/z to a singly protonated mass. For example, m/z 500.5 at charge 2
-                ' gives 1001 - H. Charge 1 leaves the value unchanged.
-                p1(np) = pm(np) * pc(np) - H * (pc(np) - 1)
-                pl(np) = np
-                ' The field order here is relied on by the re-parse loop below, which reads fields
-                ' by index.
-                s = s & Str(p1(np)) & vbTab 'lists the pseudo monoisotopic molecular mass, intensity, retention time, precursor number, ..
-                s = s & Str(pi(np)) & vbTab
-                s = s & Format(rt(np) / 60, "###.000") & vbTab
-                s = s & Str(np) & vbTab
-                s = s & Str(pm(np)) & vbTab
-                s = s & Str(pc(np)) & vbTab
-                s = s & Str(rt(np)) & vbTab
-                s = s & Str(sc(np))  'including the monoisotopic molecular mass in order to be able to sort it, same for the precursor intensity
-                lp(np) = s
-            End If
-        Loop
-        ' This is a selection sort on p1 that swaps only p1 and lp. The other arrays stay in file
-        ' order until they are rebuilt from lp below.
-        For i = 1 To np 'simple and straightforward sort in order to have the list of precursors readable
-            pMin = p1(i)
-            iMin = i
-            For i1 = i + 1 To np
-                If p1(i1) < pMin Then
-                    pMin = p1(i1)
-                    iMin = i1
+                If line = "BEGIN IONS" Then
+                    np += 1
+                    s = ""
+                    ReDim Preserve pm(np)
+                    ReDim Preserve pi(np)
+                    ReDim Preserve pc(np)
+                    ReDim Preserve rt(np)
+                    ReDim Preserve sc(np)
+                    ReDim Preserve ps(np)
+                    ReDim Preserve p1(np)
+                    ReDim Preserve lp(np)
+                    ReDim Preserve pl(np)
+                    ' Stores the position just after the BEGIN IONS line. The spectrum readers seek
+                    ' back here and skip the same five header lines read below, so the header layout
+                    ' must stay fixed.
+                    ps(np) = Seek(1)
+                    LineInput(1)
+                    nl += 1
+                    line = LineInput(1)
+                    nl += 1
+                    sl = Split(line, " ")
+                    pm(np) = Val(Mid(sl(0), 9))
+                    pi(np) = Val(sl(1))
+                    line = LineInput(1)
+                    nl += 1
+                    ' Only one character is read, so a charge of 10 or more keeps just its first
+                    ' digit.
+                    pc(np) = Val(Mid(line, 8, 1))
+                    line = LineInput(1)
+                    nl += 1
+                    ' rt is Integer, so the seconds value is rounded on assignment.
+                    rt(np) = Val(Mid(line, 13))
+                    line = LineInput(1)
+                    nl += 1
+                    sc(np) = Val(Mid(line, 7))
+                    ' Converts m/z to a singly protonated mass. For example, m/z 500.5 at charge 2
+                    ' gives 1001 - H. Charge 1 leaves the value unchanged.
+                    p1(np) = pm(np) * pc(np) - H * (pc(np) - 1)
+                    pl(np) = np
+                    ' The field order here is relied on by the re-parse loop below, which reads fields
+                    ' by index.
+                    s = s & Str(p1(np)) & vbTab 'lists the pseudo monoisotopic molecular mass, intensity, retention time, precursor number, ..
+                    s = s & Str(pi(np)) & vbTab
+                    s = s & Format(rt(np) / 60, "###.000") & vbTab
+                    s = s & Str(np) & vbTab
+                    s = s & Str(pm(np)) & vbTab
+                    s = s & Str(pc(np)) & vbTab
+                    s = s & Str(rt(np)) & vbTab
+                    s = s & Str(sc(np))  'including the monoisotopic molecular mass in order to be able to sort it, same for the precursor intensity
+                    lp(np) = s
                 End If
-            Next i1
-            p1(iMin) = p1(i)
-            p1(i) = pMin
-            sTemp = lp(iMin)
-            lp(iMin) = lp(i)
-            lp(i) = sTemp
-        Next i
-        For i = 1 To np
-            PrintLine(2, lp(i))
-        Next i
-        ' After this loop, index i is the sorted position. pl(i) keeps the original record number,
-        ' so ps, which is never reordered, must always be indexed through pl.
-        For i = 1 To np
-            sl = Split(lp(i), vbTab)
-            p1(i) = Val(sl(0))
-            pi(i) = Val(sl(1))
-            pl(i) = Val(sl(3))
-            pm(i) = Val(sl(4))
-            pc(i) = Val(sl(5))
-            rt(i) = Val(sl(6))
-            sc(i) = Val(sl(7))
-        Next i
-        FileClose(1)
-        FileClose(2)
+            Loop
+            ' This is a selection sort on p1 that swaps only p1 and lp. The other arrays stay in file
+            ' order until they are rebuilt from lp below.
+            For i = 1 To np 'simple and straightforward sort in order to have the list of precursors readable
+                pMin = p1(i)
+                iMin = i
+                For i1 = i + 1 To np
+                    If p1(i1) < pMin Then
+                        pMin = p1(i1)
+                        iMin = i1
+                    End If
+                Next i1
+                p1(iMin) = p1(i)
+                p1(i) = pMin
+                sTemp = lp(iMin)
+                lp(iMin) = lp(i)
+                lp(i) = sTemp
+            Next i
+            For i = 1 To np
+                PrintLine(2, lp(i))
+            Next i
+            ' After this loop, index i is the sorted position. pl(i) keeps the original record number,
+            ' so ps, which is never reordered, must always be indexed through pl.
+            For i = 1 To np
+                sl = Split(lp(i), vbTab)
+                p1(i) = Val(sl(0))
+                pi(i) = Val(sl(1))
+                pl(i) = Val(sl(3))
+                pm(i) = Val(sl(4))
+                pc(i) = Val(sl(5))
+                rt(i) = Val(sl(6))
+                sc(i) = Val(sl(7))
+            Next i
+        Finally
+            FileClose(1)
+            FileClose(2)
+        End Try
     End Sub
     Private Sub Load_sequences(sender As Object, e As EventArgs) Handles Button3.Click
         Dim ofd As New OpenFileDialog()
@@ -218,38 +221,41 @@ Partial Public Class Form1
         Next i2
         If MSMS_L_Found Then ' Reads the MSMS file for getting the spectrum data
             FileOpen(4, MGF_filename, OpenMode.Input)
-            ' pn is a sorted index and is mapped back to its file offset through pl.
-            Seek(4, ps(pl(pn)))
-            For i2 = 1 To 5
-                LineInput(4)
-            Next i2
-            ' nl is reused here as the fragment counter, which overwrites the line count from
-            ' parsing.
-            nl = 0
-            ReDim frm(nl)
-            ReDim fri(nl)
-            ReDim frmt(nl)
-            Do While Not EOF(4)
-                line = LineInput(4)
-                nl += 1
-                ' Any line starting with E ends the peak list. The decrement keeps nl equal to the
-                ' number of fragments read, and index 0 is unused.
-                If Mid(line, 1, 1) = "E" Then
-                    nl -= 1
-                    Exit Do
-                End If
-                ReDim Preserve frm(nl)
-                ReDim Preserve fri(nl)
-                ReDim Preserve frmt(nl)
-                sl = Split(line, " ")
-                frm(nl) = Val(sl(0))
-                fri(nl) = Val(sl(1))
-                ' Each fragment gets its own ppm window. For example, m/z 200 with frt = 10 gives
-                ' 0.002.
-                frmt(nl) = frm(nl) * frt / 1000000
-            Loop
-            nfr = nl
-            FileClose(4)
+            Try
+                ' pn is a sorted index and is mapped back to its file offset through pl.
+                Seek(4, ps(pl(pn)))
+                For i2 = 1 To 5
+                    LineInput(4)
+                Next i2
+                ' nl is reused here as the fragment counter, which overwrites the line count from
+                ' parsing.
+                nl = 0
+                ReDim frm(nl)
+                ReDim fri(nl)
+                ReDim frmt(nl)
+                Do While Not EOF(4)
+                    line = LineInput(4)
+                    nl += 1
+                    ' Any line starting with E ends the peak list. The decrement keeps nl equal to the
+                    ' number of fragments read, and index 0 is unused.
+                    If Mid(line, 1, 1) = "E" Then
+                        nl -= 1
+                        Exit Do
+                    End If
+                    ReDim Preserve frm(nl)
+                    ReDim Preserve fri(nl)
+                    ReDim Preserve frmt(nl)
+                    sl = Split(line, " ")
+                    frm(nl) = Val(sl(0))
+                    fri(nl) = Val(sl(1))
+                    ' Each fragment gets its own ppm window. For example, m/z 200 with frt = 10 gives
+                    ' 0.002.
+                    frmt(nl) = frm(nl) * frt / 1000000
+                Loop
+                nfr = nl
+            Finally
+                FileClose(4)
+            End Try
             maxfri = 0
             tfri = 0
             For i1 = 1 To nfr 'finds the maximumintensity and the cumulative intensity of the  fragments
@@ -304,31 +310,34 @@ Partial Public Class Form1
         Next i2
         If MSMS_H_Found Then 'Reads the MSMS file for the matched precursor to get the spectrum data
             FileOpen(4, MGF_filename, OpenMode.Input)
-            Seek(4, ps(pl(pnh)))
-            For i2 = 1 To 5
-                LineInput(4)
-            Next i2
-            nlh = 0
-            ReDim frmh(nlh)
-            ReDim frih(nlh)
-            ReDim frmth(nlh)
-            Do While Not EOF(4)
-                line = LineInput(4)
-                nlh += 1
-                If Mid(line, 1, 1) = "E" Then
-                    nlh -= 1
-                    Exit Do
-                End If
-                ReDim Preserve frmh(nlh)
-                ReDim Preserve frih(nlh)
-                ReDim Preserve frmth(nlh)
-                sl = Split(line, " ")
-                frmh(nlh) = Val(sl(0))
-                frih(nlh) = Val(sl(1))
-                frmth(nlh) = frmh(nlh) * frt / 1000000
-            Loop
-            nfrh = nlh
-            FileClose(4)
+            Try
+                Seek(4, ps(pl(pnh)))
+                For i2 = 1 To 5
+                    LineInput(4)
+                Next i2
+                nlh = 0
+                ReDim frmh(nlh)
+                ReDim frih(nlh)
+                ReDim frmth(nlh)
+                Do While Not EOF(4)
+                    line = LineInput(4)
+                    nlh += 1
+                    If Mid(line, 1, 1) = "E" Then
+                        nlh -= 1
+                        Exit Do
+                    End If
+                    ReDim Preserve frmh(nlh)
+                    ReDim Preserve frih(nlh)
+                    ReDim Preserve frmth(nlh)
+                    sl = Split(line, " ")
+                    frmh(nlh) = Val(sl(0))
+                    frih(nlh) = Val(sl(1))
+                    frmth(nlh) = frmh(nlh) * frt / 1000000
+                Loop
+                nfrh = nlh
+            Finally
+                FileClose(4)
+            End Try
             maxfrih = 0
             tfrih = 0
             For i1 = 1 To nfrh 'finds the maximum fragment intensity and the cumulative fragment intensity
