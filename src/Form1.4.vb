@@ -390,6 +390,7 @@ Partial Public Class Form1
             g.DrawString(mymaxfri, wi, Brushes.Black, ltx - 10, 400 + lty)
             mymaxfri = Str(mmaxst) : pp = InStr(mymaxfri, ".") : If pp > 0 Then mymaxfri = Mid(mymaxfri, 1, pp - 1)
             g.DrawString(mymaxfri, wi, Brushes.Black, 710 + ltx, 400 + lty)
+            g.Dispose() : wi.Dispose()
 
         Else
             MsgBox("MSMS spectrum is not found.")

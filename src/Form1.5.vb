@@ -75,6 +75,7 @@ Partial Public Class Form1
                     ' Draws on the shared CustomerForm, not on sender, so that property must be
                     ' set first. Drawing made through CreateGraphics is not kept, so a repaint of
                     ' the form erases the plot until the next mouse-up.
+                    If g2 IsNot Nothing Then g2.Dispose()
                     g2 = myForms.CustomerForm.CreateGraphics()
                     g2.Clear(System.Drawing.SystemColors.Control)        'clear the drawing area
                     xmin = lmbdx                                         'X-axis min (pixels)
@@ -200,9 +201,8 @@ Partial Public Class Form1
             End If
         End If
 
-        ' This test sits outside the left-button check, so releasing any button in the axis strip
-        ' pans. g2 is only created in the zoom branch, so a pan relies on an earlier zoom.
-        If 20 < e.X And e.X < 750 Then                 'Check for x within defined range
+        ' g2 is only created in the zoom branch, so a pan relies on an earlier zoom.
+        If e.Button = System.Windows.Forms.MouseButtons.Left And 20 < e.X And e.X < 750 Then 'Check for left mouse button and x within defined range
             If 420 < e.Y And e.Y < 450 Then
                 lmbuxsh = e.X                          'set lmbuxsh to the x-coordinate
                 ' Down minus up, so dragging right gives a negative shift and shows lower masses.
@@ -296,6 +296,7 @@ Partial Public Class Form1
                 Next
             End If
         End If
+        Font1.Dispose()
 
     End Sub
 
