@@ -17,7 +17,7 @@ Partial Public Class Form1
         Dim myb1, myb1cl, myy1, myy1cl, myb2, myb2cl, myy2, myy2cl As String
 
         Dim ms As New Form
-        myForms.CustomerForm = ms
+        myForms.SpectrumForm = ms
         Dim li1 As New ListBox
         Dim li2 As New ListBox
         ltx = 20 'L to R increase

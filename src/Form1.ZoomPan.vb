@@ -72,11 +72,11 @@ Partial Public Class Form1
             If 20 < e.X And e.X < 750 Then
                 If 20 < e.Y And e.Y < 420 Then
                     lmbux = e.X                                          'set lmbux to the x-coordinate
-                    ' Draws on the shared CustomerForm, not on sender, so that property must be
+                    ' Draws on the shared SpectrumForm, not on sender, so that property must be
                     ' set first. Drawing made through CreateGraphics is not kept, so a repaint of
                     ' the form erases the plot until the next mouse-up.
                     If g2 IsNot Nothing Then g2.Dispose()
-                    g2 = myForms.CustomerForm.CreateGraphics()
+                    g2 = myForms.SpectrumForm.CreateGraphics()
                     g2.Clear(System.Drawing.SystemColors.Control)        'clear the drawing area
                     xmin = lmbdx                                         'X-axis min (pixels)
                     xmax = lmbux                                         'X-axis max (pixels)
@@ -305,13 +305,13 @@ Public Class myForms
     ''' <summary>
     ''' Shared, so one form serves every caller. MouseUp draws on it.
     ''' </summary>
-    Public Shared Property CustomerForm() As System.Windows.Forms.Form
+    Public Shared Property SpectrumForm() As System.Windows.Forms.Form
         Get
-            Return m_CustomerForm
+            Return m_SpectrumForm
         End Get
         Set(ByVal Value As System.Windows.Forms.Form)
-            m_CustomerForm = Value
+            m_SpectrumForm = Value
         End Set
     End Property
-    Private Shared m_CustomerForm As System.Windows.Forms.Form     'declares CustomerForm as a form
+    Private Shared m_SpectrumForm As System.Windows.Forms.Form     'declares SpectrumForm as a form
 End Class
