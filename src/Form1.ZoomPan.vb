@@ -178,11 +178,11 @@ Partial Public Class Form1
                     For i1 = 1 To nfrh
                         ' The comparisons are strict, so a peak exactly at mmin or mmax is not
                         ' drawn.
-                        If frmh(i1) > mmin And frmh(i1) < mmax Then                    'within sub-frame for hidden fragments
+                        If frmh(i1) > mmin And frmh(i1) < mmax Then                    'within sub-frame for heavy fragments
                             nx = ltx + Round((frmh(i1) - mmin) * 730 / mr)             'ltx=begining left; change in x-coordinate
                             nxe = nx                                                   'use two equal values of x and x coordinates
                             ny = lty + 400                                             'nxy designate the intensity for the bottom of the column
-                            ' The hidden set is scaled to its own maximum, maxfrih, so its tallest
+                            ' The heavy set is scaled to its own maximum, maxfrih, so its tallest
                             ' peak also reaches the top whatever maxfri is.
                             nye = lty + 400 - frih(i1) * 400 / maxfrih                 'nye designates full intensity for the top of the column
                             g2.DrawLine(System.Drawing.Pens.Black, nx, ny, nxe, nye)       'draw a single line
@@ -277,7 +277,7 @@ Partial Public Class Form1
                     End If
                 Next
                 For i1 = 1 To nfrh
-                    If frmh(i1) > mmin And frmh(i1) < mmax Then                    'within sub-frame for hidden fragments
+                    If frmh(i1) > mmin And frmh(i1) < mmax Then                    'within sub-frame for heavy fragments
                         nx = ltx + Round((frmh(i1) - mmin) * 730 / mr)             'ltx=begining left; change in x-coordinate
                         nxe = nx                                                   'use two equal values of x and x coordinates
                         ny = lty + 400                                             'nxy designate the intensity for the bottom of the column
