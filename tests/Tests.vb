@@ -171,8 +171,7 @@ Module Tests
     End Sub
 
     Function PeptideCount(f As Form) As Integer
-        Dim n = CInt(Val(Run(f).First(Function(l) l.Contains("satisfying conditions peptides"))))
-        Return n
+        Return CInt(Val(Run(f).First(Function(l) l.Contains("satisfying conditions peptides"))))
     End Function
 
     ' Each setting is set and reset in turn: the peptide count, or the listed pairs, must change.
